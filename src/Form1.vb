@@ -31,8 +31,13 @@ Public Class Form1
             '存在しない時
             Directory.CreateDirectory(Application.StartupPath & "\BackUp")
         End If
-        ' The number is the file count plus one: with 3 logs present this writes backup_4.log.
-        Dim ofile As New StreamWriter(Application.StartupPath & "\BackUp" & "\backup_" & Directory.GetFiles(Application.StartupPath & "\BackUp").Length + 1 & ".log")
+        ' The number is the lowest one not taken: with backup_1 to backup_3 present this writes
+        ' backup_4.log, and after backup_1.log is deleted it writes backup_1.log again.
+        Dim i As Integer = 1
+        Do While File.Exists(Application.StartupPath & "\BackUp" & "\backup_" & i & ".log")
+            i = i + 1
+        Loop
+        Dim ofile As New StreamWriter(Application.StartupPath & "\BackUp" & "\backup_" & i & ".log")
         ' This saves the PATH as stored for the machine, not the edited list.
         ofile.Write("PATH-BACKUP:" & Date.Now & vbCrLf & GetEnvironmentVariable("PATH", EnvironmentVariableTarget.Machine))
         ofile.Dispose()
@@ -135,8 +140,6 @@ Public Class Form1
 
             reg_w(inistr)
         End If
-        ' Reload from the machine value so the list shows what was stored and drops unsaved edits.
-        load_PATH()
     End Sub
 
     Public Function path_Exists(ByVal Box As ListBox)
@@ -175,7 +178,7 @@ Public Class Form1
     Private Sub del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles del_button.Click
         '指定されたListBoxの項目を削除する
         If MsgBox("選択された項目" & vbCrLf & PathList.GetItemText(PathList.SelectedItem) & vbCrLf & "をリストから削除します。" & "よろしいですか？" & vbCrLf & "※環境変数PATHから削除されるわけではありません。", 36 + 256, "削除の確認 - PathEdit") = vbYes Then
-            PathList.Items.Remove(PathList.SelectedItem)
+            If PathList.SelectedIndex <> -1 Then PathList.Items.RemoveAt(PathList.SelectedIndex)
         End If
     End Sub
 
@@ -203,6 +206,8 @@ Public Class Form1
             ' propagate.
             Try
                 SetEnvironmentVariable("PATH", pathdata, EnvironmentVariableTarget.Machine)
+                ' Reload only after the write, so a refused or failed write keeps the unsaved edits.
+                load_PATH()
             Catch ex As System.Security.SecurityException
                 '例外が投げられた時
                 MsgBox("アクセス権限がありません。" & vbCrLf & "管理者権限で実行して下さい。", 16, "エラー - PathEdit")

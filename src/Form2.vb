@@ -7,9 +7,11 @@ Public Class Form2
 		Dim files As Integer = System.IO.Directory.GetFiles(Application.StartupPath + "\BackUp").Length
 		' Item i-1 maps to backup_i.log, so files must be numbered 1 to the file count in BackUp.
 		For i = 1 To files
+			SR.Dispose()
 			SR = New IO.StreamReader(Application.StartupPath + "\BackUp\backup_" & i & ".log")
 			LogList.Items.Insert(i - 1, Mid(SR.ReadLine(), 13))
 		Next
+		SR.Dispose()
 		LogList.SelectedIndex = LogList.Items.Count - 1
 	End Sub
 	Private Sub move_list() Handles LogList.SelectedIndexChanged
@@ -49,6 +51,5 @@ Public Class Form2
 		End If
 		SR.Dispose()
 		Me.Close()
-		Form1.load_PATH()
 	End Sub
 End Class

@@ -109,12 +109,13 @@ Public Class JobTests
 
     <Fact>
     Public Sub DeleteRemovesTheSelectedEntryOnlyOnYes()
-        Dim main = Start("/usr/bin;/tmp")
-        main.PathList.SelectedIndex = 0
+        Dim main = Start("/usr/bin;/tmp;/usr/bin")
+        main.PathList.SelectedIndex = 2
         Answering(AddressOf main.del_button.PerformClick, Press(DialogResult.No))
-        Assert.Equal({"/usr/bin", "/tmp"}, Entries(main.PathList))
+        Assert.Equal({"/usr/bin", "/tmp", "/usr/bin"}, Entries(main.PathList))
+        ' The selected copy goes, not an earlier equal one.
         Answering(AddressOf main.del_button.PerformClick, Press(DialogResult.Yes))
-        Assert.Equal({"/tmp"}, Entries(main.PathList))
+        Assert.Equal({"/usr/bin", "/tmp"}, Entries(main.PathList))
     End Sub
 
     <Fact>
@@ -158,16 +159,15 @@ Public Class JobTests
     <Fact>
     Public Sub WriteBacksUpAsksForMissingPathsConfirmsAndStores()
         Dim main = Start("/usr/bin")
-        Dim write = Function(answers As DialogResult())
-                        main.TextArea.Text = "/nonexistent/dir"
-                        main.add_button.PerformClick()
-                        Return Answering(AddressOf main.write_button.PerformClick, answers.Select(AddressOf Press).ToArray()).Count
-                    End Function
-        ' No to the missing path stops before the confirmation; the list is reloaded either way.
+        main.TextArea.Text = "/nonexistent/dir"
+        main.add_button.PerformClick()
+        Dim write = Function(answers As DialogResult()) Answering(AddressOf main.write_button.PerformClick, answers.Select(AddressOf Press).ToArray()).Count
+        ' No to the missing path stops before the confirmation; a No keeps the unsaved entry.
         Assert.Equal(1, write({DialogResult.No}))
-        Assert.Equal({"/usr/bin"}, Entries(main.PathList))
+        Assert.Equal({"/usr/bin", "/nonexistent/dir"}, Entries(main.PathList))
         Assert.Equal(2, write({DialogResult.Yes, DialogResult.No}))
         Assert.Equal("/usr/bin", MachinePath)
+        Assert.Equal({"/usr/bin", "/nonexistent/dir"}, Entries(main.PathList))
         Assert.Equal(2, Directory.GetFiles(BackUpFolder).Length)
         ' A confirmed write backs up once more before it stores.
         Assert.Equal(2, write({DialogResult.Yes, DialogResult.Yes}))
@@ -198,6 +198,12 @@ Public Class JobTests
         Assert.Equal(2, Directory.GetFiles(BackUpFolder).Length)
         Assert.InRange(Date.Now - Date.Parse(lines(0).Substring("PATH-BACKUP:".Length)), TimeSpan.Zero, TimeSpan.FromMinutes(1))
         Assert.Equal({"/usr/bin;/tmp"}, lines.Skip(1))
+        ' A deleted older backup frees its number; no other backup is written over.
+        File.Delete(Path.Combine(BackUpFolder, "backup_1.log"))
+        MachinePath = "/var"
+        main.Backup_button.PerformClick()
+        Assert.Equal(lines, File.ReadAllLines(Path.Combine(BackUpFolder, "backup_2.log")))
+        Assert.Equal("/var", File.ReadAllLines(Path.Combine(BackUpFolder, "backup_1.log"))(1))
     End Sub
 
     <Fact>
@@ -215,10 +221,18 @@ Public Class JobTests
         MachinePath = "/var"
         main.Backup_button.PerformClick()
         main.reload_button.PerformClick()
-        Dim logs As String() = Nothing, selected = -1, shown As String() = Nothing, restore As Form2 = Nothing
+        Dim logs As String() = Nothing, selected = -1, shown As String() = Nothing, restore As Form2 = Nothing, held As New List(Of String)
         Answering(AddressOf main.loadBu_button.PerformClick,
                   Sub(box)
                       restore = box
+                      ' The opened dialog holds none of the logs that it read.
+                      For Each log In Directory.GetFiles(BackUpFolder)
+                          Try
+                              File.Open(log, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+                          Catch ex As IOException
+                              held.Add(log)
+                          End Try
+                      Next
                       logs = Entries(restore.LogList)
                       selected = restore.LogList.SelectedIndex
                       restore.LogList.SelectedIndex = 0
@@ -232,6 +246,12 @@ Public Class JobTests
         Assert.False(restore.Visible)
         Assert.Equal({"/usr/bin", "/tmp"}, Entries(main.PathList))
         Assert.Equal(4, Directory.GetFiles(BackUpFolder).Length)
+        Assert.Empty(held)
+        ' A restore answered No keeps the unsaved edits.
+        main.TextArea.Text = "/opt"
+        main.add_button.PerformClick()
+        Answering(AddressOf main.loadBu_button.PerformClick, Sub(box) CType(box, Form2).Load_Button.PerformClick(), Press(DialogResult.No))
+        Assert.Equal({"/usr/bin", "/tmp", "/opt"}, Entries(main.PathList))
     End Sub
 
     <Fact>
