@@ -34,7 +34,7 @@ Partial Class Form1
         Me.del_button = New System.Windows.Forms.Button()
         Me.write_button = New System.Windows.Forms.Button()
         Me.dirview_button = New System.Windows.Forms.Button()
-        Me.Fieview_button = New System.Windows.Forms.Button()
+        Me.Fileview_button = New System.Windows.Forms.Button()
         Me.add_button = New System.Windows.Forms.Button()
         Me.StatusStrip = New System.Windows.Forms.StatusStrip()
         Me.label = New System.Windows.Forms.ToolStripStatusLabel()
@@ -108,7 +108,7 @@ Partial Class Form1
         Me.GroupBox1.Controls.Add(Me.del_button)
         Me.GroupBox1.Controls.Add(Me.write_button)
         Me.GroupBox1.Controls.Add(Me.dirview_button)
-        Me.GroupBox1.Controls.Add(Me.Fieview_button)
+        Me.GroupBox1.Controls.Add(Me.Fileview_button)
         Me.GroupBox1.Controls.Add(Me.add_button)
         Me.GroupBox1.Controls.Add(Me.PathList)
         Me.GroupBox1.Controls.Add(Me.TextArea)
@@ -156,14 +156,14 @@ Partial Class Form1
         Me.dirview_button.Text = "フォルダ参照(&L)"
         Me.dirview_button.UseVisualStyleBackColor = True
         '
-        'Fieview_button
+        'Fileview_button
         '
-        Me.Fieview_button.Location = New System.Drawing.Point(61, 248)
-        Me.Fieview_button.Name = "Fieview_button"
-        Me.Fieview_button.Size = New System.Drawing.Size(104, 20)
-        Me.Fieview_button.TabIndex = 4
-        Me.Fieview_button.Text = "ファイル参照(&F)"
-        Me.Fieview_button.UseVisualStyleBackColor = True
+        Me.Fileview_button.Location = New System.Drawing.Point(61, 248)
+        Me.Fileview_button.Name = "Fileview_button"
+        Me.Fileview_button.Size = New System.Drawing.Size(104, 20)
+        Me.Fileview_button.TabIndex = 4
+        Me.Fileview_button.Text = "ファイル参照(&F)"
+        Me.Fileview_button.UseVisualStyleBackColor = True
         '
         'add_button
         '
@@ -247,7 +247,7 @@ Partial Class Form1
     Friend WithEvents exit_button As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents dirview_button As System.Windows.Forms.Button
-    Friend WithEvents Fieview_button As System.Windows.Forms.Button
+    Friend WithEvents Fileview_button As System.Windows.Forms.Button
     Friend WithEvents add_button As System.Windows.Forms.Button
     Friend WithEvents write_button As System.Windows.Forms.Button
     Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip

@@ -215,7 +215,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Fileview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Fieview_button.Click
+    Private Sub Fileview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Fileview_button.Click
         'カレントディレクトリ選択ダイヤログ(ファイル)
         OpenFileDialog1.InitialDirectory = GetFolderPath(SpecialFolder.ProgramFiles)
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then

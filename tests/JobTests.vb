@@ -138,10 +138,10 @@ Public Class JobTests
         Dim chosen = GetType(JobTests).Assembly.Location
         ' The dialog opens on the chosen file, as after a click on it.
         main.OpenFileDialog1.FileName = chosen
-        Answering(AddressOf main.Fieview_button.PerformClick, Sub(box) box.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick())
+        Answering(AddressOf main.Fileview_button.PerformClick, Sub(box) box.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick())
         Assert.Equal(chosen, main.TextArea.Text)
         main.TextArea.Text = "/tmp"
-        Answering(AddressOf main.Fieview_button.PerformClick, Press(DialogResult.Cancel))
+        Answering(AddressOf main.Fileview_button.PerformClick, Press(DialogResult.Cancel))
         Assert.Equal("/tmp", main.TextArea.Text)
     End Sub
 
