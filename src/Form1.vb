@@ -18,7 +18,7 @@ Public Class Form1
     Private Sub help() Handles Me.HelpButtonClicked
         'ヘルルプファイルを開きます
         If File.Exists(Application.StartupPath & "\ReadMe.txt") = False Then
-            MsgBox("ヘルプファイル「ReadMe.txt」が見つかりません。", 16, "エラー - PathEdit")
+            MsgBox("ヘルプファイル「ReadMe.txt」が見つかりません。", vbCritical, "エラー - PathEdit")
         Else
             System.Diagnostics.Process.Start(Application.StartupPath & "\ReadMe.txt")
         End If
@@ -107,7 +107,7 @@ Public Class Form1
         End If
         ' The folder was created just above, so GetFiles cannot fail for a missing directory.
         If Directory.GetFiles(Application.StartupPath & "\BackUp").Length = 0 Then
-            MsgBox("バックアップファイルがありません。", 64, "情報 - PathEdit")
+            MsgBox("バックアップファイルがありません。", vbInformation, "情報 - PathEdit")
         Else
             Form2.Owner = Me
             ' ShowDialog fails on a form that is already visible.
@@ -155,8 +155,8 @@ Public Class Form1
         Next
         If Len(minus) <> 0 Then
 
-            ' 52+256 is Yes/No with a warning icon and No as the default. Only No stops the write.
-            If MsgBox(minus + "は無効なパスです。" & vbCrLf & "環境変数に追加しますか？", 52 + 256, "確認 - PathEdit") = vbNo Then
+            ' Only No stops the write.
+            If MsgBox(minus + "は無効なパスです。" & vbCrLf & "環境変数に追加しますか？", vbYesNo + vbExclamation + vbDefaultButton2, "確認 - PathEdit") = vbNo Then
                 Return False
             End If
         End If
@@ -177,7 +177,7 @@ Public Class Form1
 
     Private Sub del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles del_button.Click
         '指定されたListBoxの項目を削除する
-        If MsgBox("選択された項目" & vbCrLf & PathList.GetItemText(PathList.SelectedItem) & vbCrLf & "をリストから削除します。" & "よろしいですか？" & vbCrLf & "※環境変数PATHから削除されるわけではありません。", 36 + 256, "削除の確認 - PathEdit") = vbYes Then
+        If MsgBox("選択された項目" & vbCrLf & PathList.GetItemText(PathList.SelectedItem) & vbCrLf & "をリストから削除します。" & "よろしいですか？" & vbCrLf & "※環境変数PATHから削除されるわけではありません。", vbYesNo + vbQuestion + vbDefaultButton2, "削除の確認 - PathEdit") = vbYes Then
             If PathList.SelectedIndex <> -1 Then PathList.Items.RemoveAt(PathList.SelectedIndex)
         End If
     End Sub
@@ -196,7 +196,7 @@ Public Class Form1
     Sub reg_w(ByVal pathdata As String)
         '環境変数を書き込む関数
         '環境変数を変更します。本当によろしいですか
-        If MsgBox("環境変数PATHを変更します。" & vbCrLf & "本当によろしいですか？", 52 + 256, "変更の確認 - PathEdit") = vbYes Then
+        If MsgBox("環境変数PATHを変更します。" & vbCrLf & "本当によろしいですか？", vbYesNo + vbExclamation + vbDefaultButton2, "変更の確認 - PathEdit") = vbYes Then
             label.Text = "PATH自動バックアップ..."
             ' A confirmed write makes a second backup here.
             BackUp()
@@ -210,7 +210,7 @@ Public Class Form1
                 load_PATH()
             Catch ex As System.Security.SecurityException
                 '例外が投げられた時
-                MsgBox("アクセス権限がありません。" & vbCrLf & "管理者権限で実行して下さい。", 16, "エラー - PathEdit")
+                MsgBox("アクセス権限がありません。" & vbCrLf & "管理者権限で実行して下さい。", vbCritical, "エラー - PathEdit")
             End Try
         End If
     End Sub
@@ -237,7 +237,7 @@ Public Class Form1
 
     Private Sub exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exit_button.Click
         '終了メニュー
-        If MsgBox("終了します。よろしいですか？" & vbCrLf & "※書き込み処理をしていないデータは破棄されます。", 36, "確認 - PathEdit") = 6 Then
+        If MsgBox("終了します。よろしいですか？" & vbCrLf & "※書き込み処理をしていないデータは破棄されます。", vbYesNo + vbQuestion, "確認 - PathEdit") = vbYes Then
             Me.Close()
         End If
 
