@@ -125,38 +125,38 @@ Public Class Form1
         BackUp()
         label.Text = "PATH自動バックアップ完了。PATH-BACKUP:" & Date.Now
 
-        Dim inistr As String = ""
+        Dim pathdata As String = ""
         Dim i As Integer
 
         ' Join the entries with ";" and no trailing separator: "a", "b", "c" gives "a;b;c". An
         ' empty list gives "".
         For i = 1 To PathList.Items.Count
-            inistr = inistr + PathList.Items.Item(i - 1)
+            pathdata = pathdata + PathList.Items.Item(i - 1)
             If Not i = PathList.Items.Count Then
-                inistr = inistr + ";"
+                pathdata = pathdata + ";"
             End If
         Next i
         If path_Exists(PathList) = True Then
 
-            reg_w(inistr)
+            reg_w(pathdata)
         End If
     End Sub
 
     Public Function path_Exists(ByVal Box As ListBox)
-        Dim minus As String = ""
+        Dim invalid_paths As String = ""
         'すべてのカレントディレクトリに対してパスが存在するか調べる。
         For indexli = 0 To Box.Items.Count - 1
             ' Entries are expanded first so forms like %SystemRoot% are checked. A file or a
             ' directory both count as present.
             If File.Exists(ExpandEnvironmentVariables(Box.Items(indexli))) = False AndAlso Directory.Exists(ExpandEnvironmentVariables(Box.Items(indexli))) = False Then
 
-                minus = minus & Box.Items(indexli) & vbCrLf
+                invalid_paths = invalid_paths & Box.Items(indexli) & vbCrLf
             End If
         Next
-        If Len(minus) <> 0 Then
+        If Len(invalid_paths) <> 0 Then
 
             ' Only No stops the write.
-            If MsgBox(minus + "は無効なパスです。" & vbCrLf & "環境変数に追加しますか？", vbYesNo + vbExclamation + vbDefaultButton2, "確認 - PathEdit") = vbNo Then
+            If MsgBox(invalid_paths + "は無効なパスです。" & vbCrLf & "環境変数に追加しますか？", vbYesNo + vbExclamation + vbDefaultButton2, "確認 - PathEdit") = vbNo Then
                 Return False
             End If
         End If
